@@ -19,6 +19,7 @@ Module Ui
         items.Concat(menus).Single(Function(i) i.Name = name).PerformClick()
     End Sub
 
+    ''' <summary>Raises the Click event of cell Cubes<i>number</i>, as a mouse click on it does.</summary>
     Sub ClickCell(form As Form, number As Integer)
         Dim onClick = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         onClick.Invoke(form.Controls("Cubes" & number), {EventArgs.Empty})
