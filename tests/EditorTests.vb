@@ -64,7 +64,7 @@ Public MustInherit Class EditorTests(Of TForm As {Form, New})
     End Sub
 
     <Fact>
-    Public Sub OpenShowsTheChosenLevelAndCancelChangesNothing()
+    Public Sub OpenShowsTheChosenLevelWhileCancelOrADamagedFileChangesNothing()
         Dim rows = Ui.Mark(Ui.Mark(Empty, "2"c, New Point(1, 1), New Point(Width, Height)), "1"c, New Point(5, 3))
         Dim path = Ui.WriteLevel("corners.lvl", rows, "5,3")
         Using form = Ui.Show(Of TForm)()
@@ -77,6 +77,15 @@ Public MustInherit Class EditorTests(Of TForm As {Form, New})
             Open(form, path)
             Assert.Equal(Title & " - corners.lvl", form.Text)
             Assert.Equal(rows, Board(form))
+
+            Dim damaged = Ui.WriteLevel("damaged.lvl", Filled.Take(1).ToArray(), "")
+            Using answers As New Answers("Open", damaged)
+                Ui.Press(form, "TSBtn_open")
+                Assert.StartsWith("This file isn't a", answers.Shown.Last())
+            End Using
+            Assert.Equal(Title & " - corners.lvl", form.Text)
+            Assert.Equal(rows, Board(form))
+            IO.File.WriteAllText(damaged, "") 'the editor has closed the file
         End Using
     End Sub
 

@@ -87,8 +87,8 @@ End Module
 
 ''' <summary>
 ''' While it lives, answers each dialog that opens: types the file name into a file dialog, then
-''' presses the button with the given text. Shown lists each message box's message, or the title of
-''' a file dialog.
+''' presses the button with the given text, or OK on a message box that lacks it. Shown lists each
+''' message box's message, or the title of a file dialog.
 ''' </summary>
 Class Answers
     Implements IDisposable
@@ -105,7 +105,9 @@ Class Answers
                     Shown.Add(If(message Is Nothing, dialog.Text, CStr(message.GetValue(dialog))))
                     Dim nameBox = dialog.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                     If nameBox IsNot Nothing Then nameBox.Text = fileName
-                    dialog.Controls.OfType(Of Button)().First(Function(b) b.Text = button).PerformClick()
+                    Dim buttons = dialog.Controls.OfType(Of Button)()
+                    Dim pressed = If(buttons.FirstOrDefault(Function(b) b.Text = button), buttons.First(Function(b) b.Text = "OK"))
+                    pressed.PerformClick()
                 Next
             End Sub
         Ticker.Start()

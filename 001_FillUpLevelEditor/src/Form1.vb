@@ -126,20 +126,27 @@ Public Class Form1
         End With
         If OFDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then 'openfiledialog = OK
             Dim input As IO.StreamReader = IO.File.OpenText(OFDialog.FileName)
-            ' This skips the "# name" header written on save. Only the 8 board lines are read, and
-            ' the start position line after them is ignored, since the start is the cell holding
-            ' 1.
-            input.ReadLine() 'the first, starting line is always ignored
-            Dim CubesLine() As String 'create a string array using a comma as splitter
-            For y As Byte = 1 To 8 'the for() next loop reads lines and splits them, after which the values of the array are read out one by one
-                ' Each of the 8 lines must hold at least 16 comma-separated values.
-                CubesLine = input.ReadLine.Split(",")
-                For x As Byte = 1 To 16
-                    CubesArray(x, y) = CubesLine(x - 1)
+            Try
+                ' This skips the "# name" header written on save. Only the 8 board lines are read, and
+                ' the start position line after them is ignored, since the start is the cell holding
+                ' 1.
+                input.ReadLine() 'the first, starting line is always ignored
+                Dim CubesLine() As String 'create a string array using a comma as splitter
+                Dim LoadedArray(16, 8) As Byte 'the board is only replaced once the whole file is read
+                For y As Byte = 1 To 8 'the for() next loop reads lines and splits them, after which the values of the array are read out one by one
+                    ' Each of the 8 lines must hold at least 16 comma-separated values.
+                    CubesLine = input.ReadLine.Split(",")
+                    For x As Byte = 1 To 16
+                        LoadedArray(x, y) = CubesLine(x - 1)
+                    Next
                 Next
-            Next
-            Me.Text = "FillUp Level Editor - " & IO.Path.GetFileName(OFDialog.FileName) 'change the windowname to the name of the level
-            input.Close() 'close streamreader
+                CubesArray = LoadedArray
+                Me.Text = "FillUp Level Editor - " & IO.Path.GetFileName(OFDialog.FileName) 'change the windowname to the name of the level
+            Catch ex As Exception 'a file with too few lines or values, or a value that isn't a number, leaves the current level as it was
+                MessageBox.Show("This file isn't a FillUp level, or it is damaged." & vbNewLine & "The current level is kept.", "FillUp Level Editor - Opening level failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+                input.Close() 'close streamreader
+            End Try
             DisplayCubesArray() 'refresh the board
         End If
     End Sub

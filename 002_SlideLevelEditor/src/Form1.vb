@@ -234,37 +234,44 @@ Public Class Form1
             Dim FileReader As System.IO.StreamReader
             FileReader = System.IO.File.OpenText(OFDialog.FileName)
 
-            'The first line is only used for storing what the level name is. We already know that, so don't read the first line.
-            FileReader.ReadLine()
+            Try
+                'The first line is only used for storing what the level name is. We already know that, so don't read the first line.
+                FileReader.ReadLine()
 
-            'SLIDE FORMAT as for February 24 2014:
+                'SLIDE FORMAT as for February 24 2014:
 
-            'The readstuff is the thing that will matter. I'll treat it like an array. It will be a string array.
+                'The readstuff is the thing that will matter. I'll treat it like an array. It will be a string array.
 
-            'The readstuff will be 11 lines... and at the end, a sequence x,y for the player...
+                'The readstuff will be 11 lines... and at the end, a sequence x,y for the player...
 
-            'Now let's define the variables...
-            Dim readstuff() As String
-            Dim LineCounter, CubeCounter As Byte
+                'Now let's define the variables...
+                Dim readstuff() As String
+                Dim LineCounter, CubeCounter As Byte
+                Dim LoadedArray(20, 11) As Byte 'the board is only replaced once the whole file is read
 
-            For LineCounter = 1 To 11
-                ' Each of the 11 lines must hold at least 20 numbers from 0 to 255, or the
-                ' conversion or indexing throws. Extra fields are ignored. The trailing start line
-                ' is never read, because the start is taken from the grid.
-                readstuff = FileReader.ReadLine().Split(",")
+                For LineCounter = 1 To 11
+                    ' Each of the 11 lines must hold at least 20 numbers from 0 to 255, or the
+                    ' file isn't opened. Extra fields are ignored. The trailing start line
+                    ' is never read, because the start is taken from the grid.
+                    readstuff = FileReader.ReadLine().Split(",")
 
-                'readstuff read, next version is required, so the CubeCounter will be 1 back again.
-                For CubeCounter = 1 To 20
-                    'BTW, pay attention: the readstuff elements start at 0, so it's <readstuff element> <cubecounter> - 1
-                    CubesArray(CubeCounter, LineCounter) = CType(readstuff(CubeCounter - 1), Byte)
+                    'readstuff read, next version is required, so the CubeCounter will be 1 back again.
+                    For CubeCounter = 1 To 20
+                        'BTW, pay attention: the readstuff elements start at 0, so it's <readstuff element> <cubecounter> - 1
+                        LoadedArray(CubeCounter, LineCounter) = CType(readstuff(CubeCounter - 1), Byte)
+                    Next
                 Next
-            Next
 
-            'Finally, the form title.
-            Me.Text = "Slide Level Editor - " & System.IO.Path.GetFileName(OFDialog.FileName)
+                CubesArray = LoadedArray
 
-            'Finally, closing the filereader... and display cubes array
-            FileReader.Close()
+                'Finally, the form title.
+                Me.Text = "Slide Level Editor - " & System.IO.Path.GetFileName(OFDialog.FileName)
+            Catch ex As Exception 'a short or missing line, or a field that isn't a number from 0 to 255, leaves the current level as it was
+                MessageBox.Show("This file isn't a Slide level, or it is damaged." & ControlChars.NewLine & "The current level is kept.", "Slide Level Editor - Opening level failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+                'Finally, closing the filereader... and display cubes array
+                FileReader.Close()
+            End Try
             DisplayCubesArray()
 
         End If
