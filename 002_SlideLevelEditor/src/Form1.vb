@@ -41,15 +41,15 @@ Public Class Form1
         GBlack.Clear(Color.Black)
 
         'Orange (landable)
-        Dim BRed As New Bitmap(16, 16)
-        Dim GRed As Graphics
-        GRed = Graphics.FromImage(BRed)
-        GRed.Clear(Color.FromArgb(255, 255, 132, 24))
+        Dim BLandableOrange As New Bitmap(16, 16)
+        Dim GLandableOrange As Graphics
+        GLandableOrange = Graphics.FromImage(BLandableOrange)
+        GLandableOrange.Clear(Color.FromArgb(255, 255, 132, 24))
 
         TSBtn_free.Image = BGray
         TSBtn_user.Image = BOrange
         TSBtn_obstacle.Image = BBlack
-        TSBtn_finish.Image = BRed
+        TSBtn_finish.Image = BLandableOrange
 
         ' This creates the 220 tiles once. Every later change only recolors them through
         ' DisplayCubesArray.
@@ -291,7 +291,7 @@ Public Class Form1
         'be the use of the game when players can only fall or overshoot the starting or finishing point?
 
         Dim StartTest, FinishTest As Byte
-        Dim IsFinishX, IsFinishY As Byte
+        Dim StartX, StartY As Byte
         Dim Line, Column As Byte
 
         'Counting time
@@ -328,8 +328,8 @@ Public Class Form1
                         If CubesArray(WhatCube, WhatLine) = "1" Then
                             ' This stores the position of the value 1 (start) tile. The check
                             ' above ensures there is exactly one such tile.
-                            IsFinishX = WhatCube
-                            IsFinishY = WhatLine
+                            StartX = WhatCube
+                            StartY = WhatLine
                         End If
                         ' Values are separated by commas, with none after column 20. This gives
                         ' exactly the 20 fields the open routine splits on.
@@ -344,7 +344,7 @@ Public Class Form1
                     My.Computer.FileSystem.WriteAllText(SFDialog.FileName, vbNewLine, True)
                 Next
                 'Finally, the player start position.
-                My.Computer.FileSystem.WriteAllText(SFDialog.FileName, CStr(IsFinishX - 1) & "," & CStr(IsFinishY - 1), True)
+                My.Computer.FileSystem.WriteAllText(SFDialog.FileName, CStr(StartX - 1) & "," & CStr(StartY - 1), True)
 
                 'The form will be updated accordingly with the name when saving is completed.
                 Me.Text = "Slide Level Editor - " & System.IO.Path.GetFileName(SFDialog.FileName)
