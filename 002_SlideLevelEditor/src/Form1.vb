@@ -62,7 +62,6 @@ Public Class Form1
         'to travel to another line, it's as good as impossible (Unless you add a part to make it possible, which is annoying)
 
         'Define variables
-        Dim Cube As PictureBox                              'A pixelcube
         Dim WhatLine, WhatCube As Byte                           'Line amount & cube position in that line
 
 
@@ -71,15 +70,14 @@ Public Class Form1
             For WhatCube = 1 To 20
                 'Create a new PictureBox to place it into the array for storage
                 Cubes(20 * (WhatLine - 1) + WhatCube) = New PictureBox
-                Cube = Cubes(20 * (WhatLine - 1) + WhatCube)
 
-                With Cube
+                With Cubes(20 * (WhatLine - 1) + WhatCube)
                     .Size = New Size(24, 24)
                     ' Each 24-pixel tile sits on a 25-pixel pitch, leaving a 1-pixel gap. The
                     ' 26-pixel y offset keeps the grid clear of the 25-pixel-high toolstrip. For
                     ' example, the last tile lands at (476, 276).
                     .Location = New Point(25 * (WhatCube - 1) + 1, (WhatLine - 1) * 25 + 26)
-                    .Name = "Cubes" & CStr(20 * (WhatLine - 1) + WhatCube)
+                    .Name = "Cubes" & (20 * (WhatLine - 1) + WhatCube)
                     .BackColor = Color.Gray
                 End With
 
@@ -127,14 +125,13 @@ Public Class Form1
     End Sub
 
     Sub DisplayCubesArray()
-        Dim WhatLine, WhatCube, ElementValue As Byte
+        Dim WhatLine, WhatCube As Byte
 
         For WhatLine = 1 To 11
             For WhatCube = 1 To 20
-                ElementValue = CubesArray(WhatCube, WhatLine)
                 ' A value outside 0 to 3, which is possible from a loaded file, matches no case,
                 ' so the tile keeps its previous color.
-                Select Case ElementValue
+                Select Case CubesArray(WhatCube, WhatLine)
                     'Cube properties:
                     'No cube - Gray, non-landable
                     'User (You, the player) - Walkable, landable.
@@ -344,7 +341,7 @@ Public Class Form1
                     My.Computer.FileSystem.WriteAllText(SFDialog.FileName, vbNewLine, True)
                 Next
                 'Finally, the player start position.
-                My.Computer.FileSystem.WriteAllText(SFDialog.FileName, CStr(StartX - 1) & "," & CStr(StartY - 1), True)
+                My.Computer.FileSystem.WriteAllText(SFDialog.FileName, (StartX - 1) & "," & (StartY - 1), True)
 
                 'The form will be updated accordingly with the name when saving is completed.
                 Me.Text = "Slide Level Editor - " & System.IO.Path.GetFileName(SFDialog.FileName)
